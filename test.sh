@@ -12,7 +12,10 @@ for proj in */tests/*.vbproj; do
   dir=$(dirname "$proj")
   if ! dotnet build "$proj" -nologo -v q; then echo "build failed: $proj"; failed=$((failed + 1)); continue; fi
   dll="$dir/bin/Debug/net48/$(basename "$proj" .vbproj).dll"
-  out=$( (cd "$(dirname "$dll")" && timeout 900 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow) 2>&1 | tee /dev/stderr | grep 'Total:' | tail -n 1)
+  log=$(mktemp)
+  (cd "$(dirname "$dll")" && timeout 900 xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow) > "$log" 2>&1
+  cat "$log"
+  out=$(grep 'Total:' "$log" | tail -n 1)
   read -r total errors fails skipped < <(sed -E 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+), Skipped: ([0-9]+).*/\1 \2 \3 \4/' <<<"$out")
   if [[ -z ${total:-} || ! $total =~ ^[0-9]+$ ]]; then echo "no test summary: $proj"; failed=$((failed + 1)); continue; fi
   passed=$((passed + total - errors - fails - skipped)); failed=$((failed + errors + fails))

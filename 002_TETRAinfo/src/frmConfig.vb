@@ -127,7 +127,7 @@ Public Class frmConfig
 
     Private Sub frmConfig_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' This only reaches the form because KeyPreview is True.
-        If e.KeyValue = Keys.S And e.Control = True Then
+        If e.KeyCode = Keys.S And e.Control = True Then
             frmMiniT.SaveConfig("TETRAinfo.cfg")
         End If
     End Sub

@@ -487,7 +487,7 @@ Public Class frmMiniT
             ' which is -16776992.
             f.WriteLine("BackColor=" & cfgBackColor.ToArgb.ToString.Trim)
             f.WriteLine("ForeFontName=" & cfgForeFont.Name)
-            f.WriteLine("ForeFontSize=" & cfgForeFont.Size.ToString)
+            f.WriteLine("ForeFontSize=" & cfgForeFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture))
             f.WriteLine("ForeFontStyle=" & CInt(cfgForeFont.Style).ToString)
             f.WriteLine("ForeColor=" & cfgForeColor.ToArgb.ToString.Trim)
             f.WriteLine("FormLocationX=" & Me.Location.X.ToString)
@@ -695,12 +695,12 @@ Public Class frmMiniT
 
     Private Sub frmMiniT_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
-        If e.KeyValue = Keys.K And e.Control = True Then 'Ctrl+K
+        If e.KeyCode = Keys.K And e.Control = True Then 'Ctrl+K
             Timer1.Stop()
             frmConfig.Show()
         End If
 
-        If e.KeyValue = Keys.Q And e.Control = True Then 'Ctrl+Q
+        If e.KeyCode = Keys.Q And e.Control = True Then 'Ctrl+Q
             SettingsSave()
             Me.Close()
             End
