@@ -93,6 +93,7 @@ Public Class StartTests
         Ui.Run(Sub()
                    b.cfgBackOpacity = 0.65
                    b.cfgForeColor = Color.FromArgb(0, 0, 255)
+                   b.cfgBackColor = Color.FromArgb(0, 100, 0)
                    b.TCServer = "127.0.0.1"
                    b.Location = New Point(70, 80)
                    ' What Ctrl+Q and the tray's "Beenden" do before the program ends.
@@ -103,6 +104,7 @@ Public Class StartTests
         Ui.Run(Sub()
                    Assert.Equal(0.65, b2.cfgBackOpacity, 3)
                    Assert.Equal(Color.FromArgb(0, 0, 255).ToArgb, b2.cfgForeColor.ToArgb)
+                   Assert.Equal(Color.FromArgb(0, 100, 0).ToArgb, b2.cfgBackColor.ToArgb)
                    Assert.Equal("127.0.0.1", b2.TCServer)
                    Assert.Equal(New Point(70, 80), b2.Location)
                    b2.TCServer = ""

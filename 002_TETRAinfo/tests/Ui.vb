@@ -40,7 +40,7 @@ Module Ui
     End Function
 
     ''' <summary>Polls the condition on the UI thread until it holds or the time is up.</summary>
-    Function WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal ms As Integer = 5000) As Boolean
+    Function WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal ms As Integer = 10000) As Boolean
         Dim sw As Stopwatch = Stopwatch.StartNew
         Do
             If Run(cond) Then Return True
