@@ -81,7 +81,7 @@ Partial Class Form1
         '
         'Button3
         '
-        Me.Button3.Enabled = False
+        Me.Button3.Enabled = True
         Me.Button3.Location = New System.Drawing.Point(526, 7)
         Me.Button3.Name = "Button3"
         Me.Button3.Size = New System.Drawing.Size(75, 26)
@@ -91,7 +91,7 @@ Partial Class Form1
         '
         'Button4
         '
-        Me.Button4.Enabled = False
+        Me.Button4.Enabled = True
         Me.Button4.Location = New System.Drawing.Point(526, 39)
         Me.Button4.Name = "Button4"
         Me.Button4.Size = New System.Drawing.Size(75, 23)
@@ -101,7 +101,7 @@ Partial Class Form1
         '
         'Button5
         '
-        Me.Button5.Enabled = False
+        Me.Button5.Enabled = True
         Me.Button5.Location = New System.Drawing.Point(526, 68)
         Me.Button5.Name = "Button5"
         Me.Button5.Size = New System.Drawing.Size(44, 25)
@@ -190,7 +190,7 @@ Partial Class Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(526, 314)
+        Me.ClientSize = New System.Drawing.Size(614, 314)
         Me.Controls.Add(Me.LblDev1)
         Me.Controls.Add(Me.LblDev)
         Me.Controls.Add(Me.Label4)
