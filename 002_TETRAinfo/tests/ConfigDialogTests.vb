@@ -46,6 +46,6 @@ Public Class ConfigDialogTests
                    Assert.Equal(port, b.UDPPort2)
                End Sub)
         SendUdp(port, "1" & New TETRAnetlite With {.SrcISSIname = "Wagen 2", .Text = "Neu"}.Serialize)
-        Assert.True(WaitFor(Function() b.lbl1.Text = "Wagen 2 * Neu"))
+        ShowsText(b, "Wagen 2 * Neu")
     End Sub
 End Class

@@ -11,7 +11,7 @@ Public Class StartTests
                    Assert.Equal(FormBorderStyle.None, b.FormBorderStyle)
                    Assert.True(back.Visible)
                    Assert.Equal(b.Bounds, back.Bounds)
-                   Assert.Equal(MySettings.Default.BackOpacity, back.Opacity, 2)
+                   Assert.Equal(Settings().BackOpacity, back.Opacity, 2)
                    Assert.NotNull(b.notifyIcon1.Icon)
                End Sub)
         Assert.True(WaitFor(Function() Not b.Visible, 20000))
@@ -54,14 +54,14 @@ Public Class StartTests
                    b.TCPort = 3030
                    b.TCUserkey = "KEY"
                    b.Bounds = New Rectangle(30, 40, 500, 60)
-                   MySettings.Default.Key2Text = "Gruppe"
-                   MySettings.Default.Key2Color = Color.FromArgb(255, 0, 128, 0)
-                   MySettings.Default.ShowGSSIname = True
+                   Settings().Key2Text = "Gruppe"
+                   Settings().Key2Color = Color.FromArgb(255, 0, 128, 0)
+                   Settings().ShowGSSIname = True
                    Key(b, Keys.Control Or Keys.K)
                    Key(MyProject.Forms.frmConfig, Keys.Control Or Keys.S)
                    MyProject.Forms.frmConfig.Close()
-                   MySettings.Default.Key2Text = ""
-                   MySettings.Default.ShowGSSIname = False
+                   Settings().Key2Text = ""
+                   Settings().ShowGSSIname = False
                End Sub)
         Dim f As String = Path.Combine(dir, "TETRAinfo.cfg")
         Assert.True(File.Exists(f))
@@ -79,11 +79,11 @@ Public Class StartTests
                    Assert.Equal("127.0.0.1", b2.TCServer)
                    Assert.Equal(3030, b2.TCPort)
                    Assert.Equal("KEY", b2.TCUserkey)
-                   Assert.Equal("Gruppe", MySettings.Default.Key2Text)
-                   Assert.Equal(Color.FromArgb(255, 0, 128, 0).ToArgb, MySettings.Default.Key2Color.ToArgb)
-                   Assert.True(MySettings.Default.ShowGSSIname)
-                   MySettings.Default.Key2Text = ""
-                   MySettings.Default.ShowGSSIname = False
+                   Assert.Equal("Gruppe", Settings().Key2Text)
+                   Assert.Equal(Color.FromArgb(255, 0, 128, 0).ToArgb, Settings().Key2Color.ToArgb)
+                   Assert.True(Settings().ShowGSSIname)
+                   Settings().Key2Text = ""
+                   Settings().ShowGSSIname = False
                End Sub)
     End Sub
 
@@ -98,7 +98,7 @@ Public Class StartTests
                    b.Location = New Point(70, 80)
                    ' What Ctrl+Q and the tray's "Beenden" do before the program ends.
                    b.SettingsSave()
-                   MySettings.Default.Reload()
+                   Settings().Reload()
                End Sub)
         Dim b2 As frmMiniT = StartBanner()
         Ui.Run(Sub()

@@ -7,11 +7,11 @@ Public Class UdpTests
     End Function
 
     Private Shared Function BannerOn(ByVal port1 As Integer, Optional ByVal port2 As Integer = 0) As frmMiniT
-        MySettings.Default.UDPPort1 = port1
-        MySettings.Default.UDPPort2 = port2
+        Settings().UDPPort1 = port1
+        Settings().UDPPort2 = port2
         Dim b As frmMiniT = StartBanner()
-        MySettings.Default.UDPPort1 = 12121
-        MySettings.Default.UDPPort2 = 0
+        Settings().UDPPort1 = 12121
+        Settings().UDPPort2 = 0
         Return b
     End Function
 
@@ -21,14 +21,14 @@ Public Class UdpTests
         Dim b As frmMiniT = BannerOn(p1, p2)
         Ui.Run(Sub() b.FadeOut(1000))
         SendUdp(p1, Datagram("Gruppe A", "Wagen 1", "Hallo"))
-        Assert.True(WaitFor(Function() b.lbl1.Text = "Wagen 1 * Hallo"))
+        ShowsText(b, "Wagen 1 * Hallo")
         Ui.Run(Sub()
                    Assert.True(b.Visible)
                    Assert.True(b.Timer1.Enabled)
                    Assert.Matches("^\d\d:\d\d:\d\d Wagen 1 \* Hallo$", b.notifyIcon1.Text)
                End Sub)
         SendUdp(p2, Datagram("Gruppe A", "Wagen 2", "Zwei"))
-        Assert.True(WaitFor(Function() b.lbl1.Text = "Wagen 2 * Zwei"))
+        ShowsText(b, "Wagen 2 * Zwei")
         SendUdp(p1, Datagram("Gruppe A", "Wagen 3", New String("x"c, 80)))
         Assert.True(WaitFor(Function() b.lbl1.Text.StartsWith("Wagen 3 * ")))
         Assert.Equal(63, Ui.Run(Function() b.notifyIcon1.Text.Length))
@@ -44,12 +44,12 @@ Public Class UdpTests
         Threading.Thread.Sleep(500)
         Assert.Equal(before, Ui.Run(Function() b.lbl1.Text))
         SendUdp(p1, Datagram("Gruppe A", "Wagen 4", "Danach"))
-        Assert.True(WaitFor(Function() b.lbl1.Text = "Wagen 4 * Danach"))
+        ShowsText(b, "Wagen 4 * Danach")
     End Sub
 
     <Fact>
     Sub LowestMatchingKeyColoursTheBarAndTheGroupNameIsAddedWhenSet()
-        Dim s As MySettings = MySettings.Default
+        Dim s As MySettings = Settings()
         s.Key1Text = "Gruppe A" : s.Key1Color = Color.Red
         s.Key2Text = "Gruppe" : s.Key2Color = Color.Green
         s.Key3Text = "B" : s.Key3Color = Color.Blue
@@ -58,17 +58,17 @@ Public Class UdpTests
         Dim b As frmMiniT = BannerOn(p1)
         Try
             SendUdp(p1, Datagram("Gruppe A", "Wagen 1", "Eins"))
-            Assert.True(WaitFor(Function() b.lbl1.Text = "Wagen 1 * Eins"))
+            ShowsText(b, "Wagen 1 * Eins")
             Assert.Equal(Color.Red.ToArgb, Ui.Run(Function() b.pbColor.BackColor.ToArgb))
             SendUdp(p1, Datagram("Gruppe B", "Wagen 1", "Zwei"))
-            Assert.True(WaitFor(Function() b.lbl1.Text = "Wagen 1 * Zwei"))
+            ShowsText(b, "Wagen 1 * Zwei")
             Assert.Equal(Color.Green.ToArgb, Ui.Run(Function() b.pbColor.BackColor.ToArgb))
             SendUdp(p1, Datagram("Andere", "Wagen 1", "Drei"))
-            Assert.True(WaitFor(Function() b.lbl1.Text = "Wagen 1 * Drei"))
+            ShowsText(b, "Wagen 1 * Drei")
             Assert.Equal(b.TranspColor.ToArgb, Ui.Run(Function() b.pbColor.BackColor.ToArgb))
             s.ShowGSSIname = True
             SendUdp(p1, Datagram("Gruppe A", "Wagen 1", "Vier"))
-            Assert.True(WaitFor(Function() b.lbl1.Text = "Wagen 1 * Vier [Gruppe A]"))
+            ShowsText(b, "Wagen 1 * Vier [Gruppe A]")
         Finally
             s.Key1Text = "" : s.Key2Text = "" : s.Key3Text = ""
             s.ShowGSSIname = False

@@ -1,7 +1,6 @@
-Imports System.Reflection
 Imports System.Threading
 
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' All forms of a test run live on one thread with a message loop, as in the program, so that
@@ -26,7 +25,9 @@ Module Ui
             ' Forms left open when the runner unloads the tests would be closed by a thread abort
             ' inside the message loop; they are dropped first and the loop ends.
             AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Owner.Invoke(Sub()
-                                                                                    DropForms()
+                                                                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+                                                                                        f.Dispose()
+                                                                                    Next
                                                                                     Application.ExitThread()
                                                                                 End Sub)
         End If
@@ -48,42 +49,4 @@ Module Ui
         Loop While sw.ElapsedMilliseconds < ms
         Return False
     End Function
-
-    Private Sub DropForms()
-        TETRAinfo.My.MyProject.Forms.frmConfig = Nothing
-        TETRAinfo.My.MyProject.Forms.frmMiniT = Nothing
-        TETRAinfo.My.MyProject.Forms.frmBack = Nothing
-    End Sub
-
-    ''' <summary>A key press as the form's KeyDown handlers see it.</summary>
-    Sub Key(ByVal f As Form, ByVal k As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(k)})
-    End Sub
-
-    ''' <summary>
-    ''' Drops the program's default forms and shows a new banner, which runs its Load as at start.
-    ''' </summary>
-    Function StartBanner(Optional ByVal TimerInterval As Integer = 600000) As frmMiniT
-        TETRAinfo.My.MySettings.Default.TimerInterval = TimerInterval
-        Return Run(Function()
-                       DropForms()
-                       TETRAinfo.My.MyProject.Forms.frmMiniT.Show()
-                       Return TETRAinfo.My.MyProject.Forms.frmMiniT
-                   End Function)
-    End Function
-End Module
-
-Module Udp
-    Function FreeUdpPort() As Integer
-        Dim u As New System.Net.Sockets.UdpClient(0)
-        FreeUdpPort = CType(u.Client.LocalEndPoint, System.Net.IPEndPoint).Port
-        u.Close()
-    End Function
-
-    Sub SendUdp(ByVal port As Integer, ByVal message As String)
-        Using u As New System.Net.Sockets.UdpClient
-            Dim b() As Byte = System.Text.Encoding.UTF8.GetBytes(message)
-            u.Send(b, b.Length, "127.0.0.1", port)
-        End Using
-    End Sub
 End Module
