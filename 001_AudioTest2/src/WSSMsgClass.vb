@@ -11,7 +11,7 @@ Public Class WSSMsgClass
     Public PacketLen As UInt64 = 99990 'packet len
 
     Sub New(ByVal Msg As String)
-        If Msg.Length = 0 Then
+        If Msg.Length < 2 Then
             Me.Text = ""
             Me.Type = -1
             Exit Sub
