@@ -94,6 +94,7 @@ Public Class StartTests
                    b.cfgBackOpacity = 0.65
                    b.cfgForeColor = Color.FromArgb(0, 0, 255)
                    b.cfgBackColor = Color.FromArgb(0, 100, 0)
+                   b.cfgForeFont = New Font(b.cfgForeFont.FontFamily, 18.75!, FontStyle.Bold)
                    b.TCServer = "127.0.0.1"
                    b.Location = New Point(70, 80)
                    ' What Ctrl+Q and the tray's "Beenden" do before the program ends.
@@ -105,6 +106,8 @@ Public Class StartTests
                    Assert.Equal(0.65, b2.cfgBackOpacity, 3)
                    Assert.Equal(Color.FromArgb(0, 0, 255).ToArgb, b2.cfgForeColor.ToArgb)
                    Assert.Equal(Color.FromArgb(0, 100, 0).ToArgb, b2.cfgBackColor.ToArgb)
+                   Assert.Equal(18.75!, b2.cfgForeFont.Size)
+                   Assert.Equal(FontStyle.Bold, b2.cfgForeFont.Style)
                    Assert.Equal("127.0.0.1", b2.TCServer)
                    Assert.Equal(New Point(70, 80), b2.Location)
                    b2.TCServer = ""

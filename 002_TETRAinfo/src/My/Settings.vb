@@ -11,5 +11,20 @@ Namespace My
             Me.BackColor = Me.BackColor
             Me.ForeColor = Me.ForeColor
         End Sub
+
+        ''' <summary>
+        ''' Mono's FontConverter writes the font size with the current culture's decimal separator
+        ''' ("20,25pt" in German), which it cannot read back; the settings are saved under the
+        ''' invariant culture they are read with.
+        ''' </summary>
+        Public Overrides Sub Save()
+            Dim culture As Global.System.Globalization.CultureInfo = Global.System.Threading.Thread.CurrentThread.CurrentCulture
+            Global.System.Threading.Thread.CurrentThread.CurrentCulture = Global.System.Globalization.CultureInfo.InvariantCulture
+            Try
+                MyBase.Save()
+            Finally
+                Global.System.Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
+        End Sub
     End Class
 End Namespace
