@@ -659,6 +659,22 @@ Public Class frmMiniT
         End If
     End Sub
 
+    ''' <summary>
+    ''' Every border change of the banner (frmConfig's Load and FormClosing, the double click) keeps
+    ''' its size, as Windows does. This meets a Mono fault: there a form with ControlBox = False
+    ''' loses height each time its border style changes.
+    ''' </summary>
+    Public Shadows Property FormBorderStyle As FormBorderStyle
+        Get
+            Return MyBase.FormBorderStyle
+        End Get
+        Set(ByVal value As FormBorderStyle)
+            Dim s As Size = Me.Size
+            MyBase.FormBorderStyle = value
+            Me.Size = s
+        End Set
+    End Property
+
     Private Sub frmMiniT_Shown(sender As Object, e As EventArgs) Handles Me.Shown 'ganz beginn ses Programms
         frmBack.Enabled = True
         frmBack.BringToFront()

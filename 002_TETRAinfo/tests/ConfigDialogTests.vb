@@ -48,4 +48,26 @@ Public Class ConfigDialogTests
         SendUdp(port, "1" & New TETRAnetlite With {.SrcISSIname = "Wagen 2", .Text = "Neu"}.Serialize)
         ShowsText(b, "Wagen 2 * Neu")
     End Sub
+
+    <Fact>
+    Sub BorderTogglesOfDialogAndDoubleClickKeepTheBannerSize()
+        Dim b As frmMiniT = StartBanner()
+        Ui.Run(Sub()
+                   Dim size As Size = b.Size
+                   For Each close As String In {"Cancel", "Save", "Cancel", "Save"}
+                       Key(b, Keys.Control Or Keys.K)
+                       Dim c As frmConfig = MyProject.Forms.frmConfig
+                       Assert.Equal(FormBorderStyle.SizableToolWindow, b.FormBorderStyle)
+                       If close = "Save" Then c.btnSave.PerformClick() Else c.btnCancel.PerformClick()
+                       Assert.Equal(FormBorderStyle.None, b.FormBorderStyle)
+                       Assert.Equal(size, b.Size)
+                   Next
+                   For i As Integer = 1 To 2
+                       GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+                       Assert.Equal(size, b.Size)
+                   Next
+                   b.SettingsSave()
+                   Assert.Equal(size.Height, Settings().FormHeight)
+               End Sub)
+    End Sub
 End Class
