@@ -419,6 +419,9 @@ Public Class frmMiniT
             My.Application.DoEvents()
         Catch ex As Exception
         End Try
+        ' The tray icon is removed here, before the End of Ctrl+Q and "Beenden". This meets a Mono
+        ' fault: an icon left to the finalizer at exit can hang the program in its X11 removal.
+        notifyIcon1.Dispose()
     End Sub
 
     Sub SettingsLoad()

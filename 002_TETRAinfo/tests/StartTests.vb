@@ -114,4 +114,17 @@ Public Class StartTests
                    b2.SettingsSave()
                End Sub)
     End Sub
+
+    <Fact>
+    Sub ClosingAsCtrlQAndBeendenDoRemovesTheTrayIconBeforeTheEnd()
+        Dim b As frmMiniT = StartBanner()
+        Ui.Run(Sub()
+                   Dim removed As Boolean = False
+                   AddHandler b.notifyIcon1.Disposed, Sub() removed = True
+                   ' Ctrl+Q and "Beenden" without the End that follows.
+                   b.SettingsSave()
+                   b.Close()
+                   Assert.True(removed)
+               End Sub)
+    End Sub
 End Class
