@@ -664,8 +664,9 @@ Public Class frmMiniT
 
     ''' <summary>
     ''' Every border change of the banner (frmConfig's Load and FormClosing, the double click) keeps
-    ''' its size, as Windows does. This meets a Mono fault: there a form with ControlBox = False
-    ''' loses height each time its border style changes.
+    ''' its size, and lays out its label and colour bar again, as Windows does. This meets a Mono
+    ''' fault: there a form with ControlBox = False loses height each time its border style changes,
+    ''' and setting the size back alone leaves its contents at the framed size.
     ''' </summary>
     Public Shadows Property FormBorderStyle As FormBorderStyle
         Get
@@ -675,6 +676,7 @@ Public Class frmMiniT
             Dim s As Size = Me.Size
             MyBase.FormBorderStyle = value
             Me.Size = s
+            Me.PerformLayout()
         End Set
     End Property
 

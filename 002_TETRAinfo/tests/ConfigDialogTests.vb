@@ -53,7 +53,7 @@ Public Class ConfigDialogTests
     Sub BorderTogglesOfDialogAndDoubleClickKeepTheBannerSize()
         Dim b As frmMiniT = StartBanner()
         Ui.Run(Sub()
-                   Dim size As Size = b.Size
+                   Dim size As Size = b.Size, label As Size = b.lbl1.Size, bar As Size = b.pbColor.Size
                    For Each close As String In {"Cancel", "Save", "Cancel", "Save"}
                        Key(b, Keys.Control Or Keys.K)
                        Dim c As frmConfig = MyProject.Forms.frmConfig
@@ -61,11 +61,15 @@ Public Class ConfigDialogTests
                        If close = "Save" Then c.btnSave.PerformClick() Else c.btnCancel.PerformClick()
                        Assert.Equal(FormBorderStyle.None, b.FormBorderStyle)
                        Assert.Equal(size, b.Size)
+                       Assert.Equal(label, b.lbl1.Size)
+                       Assert.Equal(bar, b.pbColor.Size)
                    Next
                    For i As Integer = 1 To 2
                        GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
                        Assert.Equal(size, b.Size)
                    Next
+                   Assert.Equal(label, b.lbl1.Size)
+                   Assert.Equal(bar, b.pbColor.Size)
                    b.SettingsSave()
                    Assert.Equal(size.Height, Settings().FormHeight)
                End Sub)
