@@ -67,10 +67,10 @@ Public Class Form1
 
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
         ' Recording is stopped before the writers are closed. Closing a WaveFileWriter completes
-        ' the WAV header lengths.
+        ' the WAV header lengths. Before the first recording there are no writers to close.
         newWave.StopRecording()
-        waveFileL.Close()
-        waveFileR.Close()
+        If waveFileL IsNot Nothing Then waveFileL.Close()
+        If waveFileR IsNot Nothing Then waveFileR.Close()
         newWave.Dispose()
         Button1.Enabled = True
     End Sub
@@ -131,7 +131,7 @@ Public Class Form1
 
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         ' The button toggles playback. Each start builds new outputs and providers. Each stop
-        ' halts the timer and both outputs.
+        ' halts the timer and both outputs and releases them.
         PlayStarted = Not PlayStarted
         If PlayStarted = True Then
             waveOut = New WaveOut
@@ -170,6 +170,8 @@ Public Class Form1
 
             waveOut.Stop()
             waveOut2.Stop()
+            waveOut.Dispose()
+            waveOut2.Dispose()
         End If
 
     End Sub
@@ -238,8 +240,12 @@ Public Class Form1
                 ' clipped.
                 g.DrawLine(pen, CCCount, 42 - ((by(CCCount * 2) - 128) \ 3), CCCount, 43 + ((by(CCCount * 2) - 128) \ 3))
             Next
+            pen.Dispose()
         End Using
+        ' The bitmap shown before is released once the new one is in place.
+        Dim oldImage As Image = pb0.Image
         pb0.Image = bmp
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
     Public Sub ArrayToPb1(ByRef by() As Byte)
         Dim bmp As New Bitmap(pb1.Width, pb1.Height)
@@ -250,8 +256,12 @@ Public Class Form1
             For CCCount = 0 To by.Length \ 2 - 1
                 g.DrawLine(pen, CCCount, 42 - ((by(CCCount * 2) - 128) \ 3), CCCount, 43 + ((by(CCCount * 2) - 128) \ 3))
             Next
+            pen.Dispose()
         End Using
+        ' The bitmap shown before is released once the new one is in place.
+        Dim oldImage As Image = pb1.Image
         pb1.Image = bmp
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
 #Region "Nachricht TC - Client1"

@@ -98,7 +98,12 @@ Public Class TCPClientVELROTEC
     Private Sub ReadClientStream()
         If ClientStream.CanRead Then
             Try
-                ClientStream.BeginRead(byteResponse, 0, byteResponse.Length, AddressOf DataReceived, ClientStream)
+                ' With a handler on ReceivedDataByte the reads go to the byte callback.
+                If ReceivedDataByteEvent IsNot Nothing Then
+                    ClientStream.BeginRead(byteResponse, 0, byteResponse.Length, AddressOf DataReceivedByte, ClientStream)
+                Else
+                    ClientStream.BeginRead(byteResponse, 0, byteResponse.Length, AddressOf DataReceived, ClientStream)
+                End If
             Catch Ex As Exception
             End Try
         End If
@@ -113,11 +118,11 @@ Public Class TCPClientVELROTEC
             If ClientStream IsNot Nothing AndAlso ClientStream.CanRead Then
                 b = ClientStream.EndRead(ar)
             Else
-                b = 0
+                ' Disconnect has closed the stream and raised Disconnected already.
+                Exit Sub
             End If
             Dim str As String = Encoding.GetString(byteResponse, 0, b)
-            ' EndRead returns 0 when the peer has closed the connection. A missing stream is
-            ' treated the same way.
+            ' EndRead returns 0 when the peer has closed the connection.
             If b = 0 Then
                 If ClientStream IsNot Nothing Then
                     ClientStream.Close()
@@ -144,7 +149,9 @@ Public Class TCPClientVELROTEC
                 Call ReadClientStream()
             End If
         Catch Ex As Exception
-            ' A read error closes the connection without raising Disconnected.
+            ' A read error, such as a reset by the peer, closes the connection and raises
+            ' Disconnected, unless Disconnect has closed the stream and raised it already.
+            Dim WasOpen As Boolean = ClientStream IsNot Nothing AndAlso ClientStream.CanRead
             IsConnected = False
             If ClientStream IsNot Nothing Then
                 ClientStream.Close()
@@ -152,6 +159,12 @@ Public Class TCPClientVELROTEC
             ClientStream = Nothing
             If Not IsNothing(Client) Then
                 Client.Close()
+            End If
+            If WasOpen Then
+                Try
+                    RaiseEvent Disconnected(Ex.Message)
+                Catch
+                End Try
             End If
         End Try
     End Sub
@@ -162,7 +175,7 @@ Public Class TCPClientVELROTEC
             If ClientStream IsNot Nothing AndAlso ClientStream.CanRead Then
                 b = ClientStream.EndRead(ar)
             Else
-                b = 0
+                Exit Sub
             End If
             If b = 0 Then
                 If ClientStream IsNot Nothing Then
@@ -192,6 +205,7 @@ Public Class TCPClientVELROTEC
                 Call ReadClientStream()
             End If
         Catch Ex As Exception
+            Dim WasOpen As Boolean = ClientStream IsNot Nothing AndAlso ClientStream.CanRead
             IsConnected = False
             If ClientStream IsNot Nothing Then
                 ClientStream.Close()
@@ -199,6 +213,12 @@ Public Class TCPClientVELROTEC
             ClientStream = Nothing
             If Not IsNothing(Client) Then
                 Client.Close()
+            End If
+            If WasOpen Then
+                Try
+                    RaiseEvent Disconnected(Ex.Message)
+                Catch
+                End Try
             End If
         End Try
     End Sub

@@ -63,6 +63,13 @@ Public Class WSSMsgClass
             dataPos = 10
         End If
 
+        ' A masked frame needs its four key bytes after the length.
+        If mPos And Msg.Length < dataPos + 4 Then
+            Me.Text = ""
+            Me.Type = -1
+            Exit Sub
+        End If
+
         Dim maskData As New List(Of Byte)
         'OpData.Bin.Masks.bit4
         For i As Integer = dataPos To dataPos + 3
@@ -109,7 +116,7 @@ Public Class WSSMsgClass
     ''' Same parsing as the String constructor, but it reads the bytes directly without re-encoding.
     ''' </summary>
     Sub New(ByVal bData() As Byte)
-        If bData.Length = 0 Then
+        If bData.Length < 2 Then
             Me.Text = ""
             Me.Type = -1
             Exit Sub
@@ -134,13 +141,29 @@ Public Class WSSMsgClass
         Me.DataLen = tmpLen
         Dim dataPos As Integer = 2
         If tmpLen = 126 Then
+            If bData.Length < 4 Then
+                Me.Text = ""
+                Me.Type = -1
+                Exit Sub
+            End If
             'OpData.Bin.Extended.bit2
             Me.DataLen = CInt(bData(2)) * 256 + CInt(bData(3))
             dataPos = 4
         ElseIf tmpLen = 127 Then
+            If bData.Length < 10 Then
+                Me.Text = ""
+                Me.Type = -1
+                Exit Sub
+            End If
             'OpData.Bin.Extended.bit8
             Me.DataLen = CInt(bData(6)) * 256 * 256 * 256 + CInt(bData(7)) * 256 * 256 + CInt(bData(8)) * 256 + CInt(bData(9))
             dataPos = 10
+        End If
+
+        If mPos And bData.Length < dataPos + 4 Then
+            Me.Text = ""
+            Me.Type = -1
+            Exit Sub
         End If
 
         Dim maskData As New List(Of Byte)

@@ -44,6 +44,9 @@ Public Class Form1Tests
     Sub RecordingTheChosenDeviceSplitsItsChannelsIntoTwoCompleteFiles()
         Dim f As Form1 = OpenWindow("Erstes", "Zweites")
         Ui.Run(Sub()
+                   ' Stop before any recording has nothing to close.
+                   f.Button2.PerformClick()
+                   Assert.True(f.Button1.Enabled)
                    Combo(f).SelectedIndex = 1
                    f.Button1.PerformClick()
                    Assert.False(f.Button1.Enabled)

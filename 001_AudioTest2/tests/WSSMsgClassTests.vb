@@ -33,6 +33,18 @@ Public Class WSSMsgClassTests
         Dim cut As New WSSMsgClass(Text({&H82, 5, 1, 2}))
         Assert.Equal(-1, cut.Type)
         Assert.Null(cut.Data)
+        ' A masked header whose key has not fully arrived.
+        Assert.Equal(-1, New WSSMsgClass(Text({&H81, &H85, 1, 2})).Type)
+    End Sub
+
+    <Fact>
+    Sub TruncatedBytesGiveTypeMinusOne()
+        For Each b As Byte() In {New Byte() {&H82}, New Byte() {&H82, 126, 1}, New Byte() {&H82, 127, 0, 0, 0, 0, 0}, New Byte() {&H81, &H85, 1, 2}}
+            Dim m As New WSSMsgClass(b)
+            Assert.Equal(-1, m.Type)
+            Assert.Null(m.Data)
+        Next
+        Assert.Equal({CByte(1), CByte(200)}, New WSSMsgClass(New Byte() {&H82, &H82, 0, 0, 0, 0, 1, 200}).Data)
     End Sub
 
     <Fact>
