@@ -81,7 +81,12 @@ Public Class TCPClientVELROTEC
     Private Sub ReadClientStream()
         If ClientStream.CanRead Then
             Try
-                ClientStream.BeginRead(byteResponse, 0, byteResponse.Length, AddressOf DataReceived, ClientStream)
+                ' With a handler on ReceivedDataByte the reads go to the byte callback.
+                If ReceivedDataByteEvent IsNot Nothing Then
+                    ClientStream.BeginRead(byteResponse, 0, byteResponse.Length, AddressOf DataReceivedByte, ClientStream)
+                Else
+                    ClientStream.BeginRead(byteResponse, 0, byteResponse.Length, AddressOf DataReceived, ClientStream)
+                End If
             Catch ex As Exception
             End Try
         End If
@@ -98,11 +103,11 @@ Public Class TCPClientVELROTEC
             If ClientStream IsNot Nothing AndAlso ClientStream.CanRead Then
                 _numBytesRead = ClientStream.EndRead(ar)
             Else
-                _numBytesRead = 0
+                ' Disconnect has closed the stream and raised Disconnected already.
+                Exit Sub
             End If
             sResponse = enc.GetString(byteResponse, 0, _numBytesRead)
-            ' Zero bytes means the peer closed the connection, or the stream was already cleared
-            ' by Disconnect.
+            ' Zero bytes means the peer closed the connection.
             If _numBytesRead = 0 Then
                 If ClientStream IsNot Nothing Then ClientStream.Close()
                 ClientStream = Nothing
@@ -119,10 +124,16 @@ Public Class TCPClientVELROTEC
                 ReadClientStream()
             End If
         Catch ex As Exception
+            ' A read error, such as a reset by the peer, closes the connection and raises
+            ' Disconnected, unless Disconnect has closed the stream and raised it already.
+            Dim WasOpen As Boolean = ClientStream IsNot Nothing AndAlso ClientStream.CanRead
             IsConnected = False
             If ClientStream IsNot Nothing Then ClientStream.Close()
             ClientStream = Nothing
             If Not IsNothing(Client) Then Client.Close()
+            If WasOpen Then
+                Try : RaiseEvent Disconnected(ex.Message) : Catch : End Try
+            End If
         End Try
     End Sub
 
@@ -136,7 +147,7 @@ Public Class TCPClientVELROTEC
             If ClientStream IsNot Nothing AndAlso ClientStream.CanRead Then
                 _numBytesRead = ClientStream.EndRead(ar)
             Else
-                _numBytesRead = 0
+                Exit Sub
             End If
             If _numBytesRead = 0 Then
                 If ClientStream IsNot Nothing Then ClientStream.Close()
@@ -155,10 +166,16 @@ Public Class TCPClientVELROTEC
                 ReadClientStream()
             End If
         Catch ex As Exception
+            ' A read error, such as a reset by the peer, closes the connection and raises
+            ' Disconnected, unless Disconnect has closed the stream and raised it already.
+            Dim WasOpen As Boolean = ClientStream IsNot Nothing AndAlso ClientStream.CanRead
             IsConnected = False
             If ClientStream IsNot Nothing Then ClientStream.Close()
             ClientStream = Nothing
             If Not IsNothing(Client) Then Client.Close()
+            If WasOpen Then
+                Try : RaiseEvent Disconnected(ex.Message) : Catch : End Try
+            End If
         End Try
     End Sub
 

@@ -191,13 +191,15 @@ Public Class frmConfig
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        ' Putting the stored values back on the sliders undoes the live preview on frmBack. Font
-        ' changes already sent to frmMiniT.lbl1 are not undone here.
+        ' Putting the stored values back on the sliders undoes the live preview on frmBack, and
+        ' the stored font and colour undo what the font dialog sent to frmMiniT.lbl1.
         trkBlue.Value = frmMiniT.cfgBackColor.B
         trkRed.Value = frmMiniT.cfgBackColor.R
         trkGreen.Value = frmMiniT.cfgBackColor.G
         trkTransp.Value = 100 - CInt(frmMiniT.cfgBackOpacity * 100)
         SetBackColor()
+        frmMiniT.lbl1.Font = frmMiniT.cfgForeFont
+        frmMiniT.lbl1.ForeColor = frmMiniT.cfgForeColor
         Me.Close()
     End Sub
 
@@ -228,7 +230,8 @@ Public Class frmConfig
 
     ''' <summary>
     ''' The chosen font and colour are pushed to the main label right away, before Save is pressed.
-    ''' Save then copies them from lblSchrift into the cfg values.
+    ''' Save then copies them from lblSchrift into the cfg values, and Cancel puts the stored ones
+    ''' back.
     ''' </summary>
     Private Sub btnFontType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFontType.Click, lblSchrift.Click
         ' Create new FontDialog object named FontDialog1.

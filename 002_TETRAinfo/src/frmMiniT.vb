@@ -104,34 +104,39 @@ Public Class frmMiniT
             Dim bytes As Byte() = UCl.EndReceive(ar, sender)
             Dim message As String = Encoding.UTF8.GetString(bytes)
 
-            ' Only datagrams whose first character is "1" are decoded, and the rest of the string
-            ' goes to TETRAnetlite.
-            If message.StartsWith("1") Then
-                Dim T As New TETRAnetlite
-                T.Deserialize = message.Substring(1)
-                ' Texts starting with "SDS: GPS:" are ignored, so no banner appears for them.
-                If Not T.Text.StartsWith("SDS: GPS:") Then
-                    Dim TP As New TextPlus
-                    Me.notifyIcon1.Text = TrayText(Now.ToString("HH:mm:ss") & " " & T.SrcISSIname & " * " & T.Text)
-                    TP.Text = T.SrcISSIname & " * " & T.Text
-                    If My.Settings.ShowGSSIname Then TP.Text = T.SrcISSIname & " * " & T.Text & " [" & T.GSSIname & "]"
+            ' A datagram that cannot be decoded or shown is dropped, and the socket is still
+            ' re-armed below.
+            Try
+                ' Only datagrams whose first character is "1" are decoded, and the rest of the
+                ' string goes to TETRAnetlite.
+                If message.StartsWith("1") Then
+                    Dim T As New TETRAnetlite
+                    T.Deserialize = message.Substring(1)
+                    ' Texts starting with "SDS: GPS:" are ignored, so no banner appears for them.
+                    If Not T.Text.StartsWith("SDS: GPS:") Then
+                        Dim TP As New TextPlus
+                        Me.notifyIcon1.Text = TrayText(Now.ToString("HH:mm:ss") & " " & T.SrcISSIname & " * " & T.Text)
+                        TP.Text = T.SrcISSIname & " * " & T.Text
+                        If My.Settings.ShowGSSIname Then TP.Text = T.SrcISSIname & " * " & T.Text & " [" & T.GSSIname & "]"
 
-                    ' Applied from Key4 down to Key1, so when several keys match the group name,
-                    ' the lowest key number sets the colour.
-                    If My.Settings.Key4Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key4Text) Then TP.pbColor = My.Settings.Key4Color
-                    If My.Settings.Key3Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key3Text) Then TP.pbColor = My.Settings.Key3Color
-                    If My.Settings.Key2Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key2Text) Then TP.pbColor = My.Settings.Key2Color
-                    If My.Settings.Key1Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key1Text) Then TP.pbColor = My.Settings.Key1Color
+                        ' Applied from Key4 down to Key1, so when several keys match the group name,
+                        ' the lowest key number sets the colour.
+                        If My.Settings.Key4Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key4Text) Then TP.pbColor = My.Settings.Key4Color
+                        If My.Settings.Key3Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key3Text) Then TP.pbColor = My.Settings.Key3Color
+                        If My.Settings.Key2Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key2Text) Then TP.pbColor = My.Settings.Key2Color
+                        If My.Settings.Key1Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key1Text) Then TP.pbColor = My.Settings.Key1Color
 
-                    ' ShowText raises the banner, and the previous foreground window is restored
-                    ' afterwards so keyboard focus returns to the program in use.
-                    Dim oldhandle As Long
-                    oldhandle = GetForegroundWindow()
-                    ShowText(TP)
-                    SetForegroundWindow(oldhandle)
+                        ' ShowText raises the banner, and the previous foreground window is restored
+                        ' afterwards so keyboard focus returns to the program in use.
+                        Dim oldhandle As Long
+                        oldhandle = GetForegroundWindow()
+                        ShowText(TP)
+                        SetForegroundWindow(oldhandle)
 
+                    End If
                 End If
-            End If
+            Catch ex As Exception
+            End Try
             Dim s As UdpState = New UdpState
             UCl.BeginReceive(AddressOf UDPReceive, s)
         Catch ex As Exception
@@ -147,26 +152,29 @@ Public Class frmMiniT
             Dim bytes As Byte() = UCl2.EndReceive(ar, sender)
             Dim message As String = Encoding.UTF8.GetString(bytes)
 
-            If message.StartsWith("1") Then
-                Dim T As New TETRAnetlite
-                T.Deserialize = message.Substring(1)
-                If Not T.Text.StartsWith("SDS: GPS:") Then
-                    Me.notifyIcon1.Text = TrayText(Now.ToString("HH:mm:ss") & " " & T.SrcISSIname & " * " & T.Text)
-                    Dim TP As New TextPlus
-                    TP.Text = T.SrcISSIname & " * " & T.Text
-                    If My.Settings.ShowGSSIname Then TP.Text = T.SrcISSIname & " * " & T.Text & " [" & T.GSSIname & "]"
+            Try
+                If message.StartsWith("1") Then
+                    Dim T As New TETRAnetlite
+                    T.Deserialize = message.Substring(1)
+                    If Not T.Text.StartsWith("SDS: GPS:") Then
+                        Me.notifyIcon1.Text = TrayText(Now.ToString("HH:mm:ss") & " " & T.SrcISSIname & " * " & T.Text)
+                        Dim TP As New TextPlus
+                        TP.Text = T.SrcISSIname & " * " & T.Text
+                        If My.Settings.ShowGSSIname Then TP.Text = T.SrcISSIname & " * " & T.Text & " [" & T.GSSIname & "]"
 
-                    If My.Settings.Key4Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key4Text) Then TP.pbColor = My.Settings.Key4Color
-                    If My.Settings.Key3Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key3Text) Then TP.pbColor = My.Settings.Key3Color
-                    If My.Settings.Key2Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key2Text) Then TP.pbColor = My.Settings.Key2Color
-                    If My.Settings.Key1Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key1Text) Then TP.pbColor = My.Settings.Key1Color
+                        If My.Settings.Key4Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key4Text) Then TP.pbColor = My.Settings.Key4Color
+                        If My.Settings.Key3Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key3Text) Then TP.pbColor = My.Settings.Key3Color
+                        If My.Settings.Key2Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key2Text) Then TP.pbColor = My.Settings.Key2Color
+                        If My.Settings.Key1Text <> "" AndAlso T.GSSIname.Contains(My.Settings.Key1Text) Then TP.pbColor = My.Settings.Key1Color
 
-                    Dim oldhandle As Long
-                    oldhandle = GetForegroundWindow()
-                    ShowText(TP)
-                    SetForegroundWindow(oldhandle)
+                        Dim oldhandle As Long
+                        oldhandle = GetForegroundWindow()
+                        ShowText(TP)
+                        SetForegroundWindow(oldhandle)
+                    End If
                 End If
-            End If
+            Catch ex As Exception
+            End Try
             Dim s As UdpState = New UdpState
             UCl2.BeginReceive(AddressOf UDPReceive2, s)
         Catch ex As Exception
