@@ -7,10 +7,10 @@ Imports NAudio.Wave
 ''' </summary>
 Public Class Form1
 
-    Public B1 As Long
-    Public T1 As Long
-    Public B2 As Long
-    Public T2 As Long
+    Public DecompressedBytes1 As Long
+    Public CompressedBytes1 As Long
+    Public DecompressedBytes2 As Long
+    Public CompressedBytes2 As Long
     ''' <summary>
     ''' 1600 bytes is 200 ms of 8 kHz 8-bit mono audio. Form1_Load fills it with 128, which is the
     ''' zero level of unsigned 8-bit PCM, so it plays as silence.
@@ -38,7 +38,6 @@ Public Class Form1
         newWave.DeviceNumber = 0
         newWave.WaveFormat = New WaveFormat(8000, 8, 2)
         AddHandler newWave.DataAvailable, AddressOf waveIn_DataAvailable
-        Dim cDev1 As CoreAudioApi.MMDevice = comboWasapiDevices.SelectedItem
         Dim i As Int32
         Dim j As WaveInCapabilities = WaveIn.GetCapabilities(0)
         j.ToString()
@@ -89,10 +88,10 @@ Public Class Form1
             comboWasapiDevices.DataSource = cDevs
             comboWasapiDevices.DisplayMember = "FriendlyName"
             '****************************************************
-            B1 = 0
-            T1 = 0
-            B2 = 0
-            T2 = 0
+            DecompressedBytes1 = 0
+            CompressedBytes1 = 0
+            DecompressedBytes2 = 0
+            CompressedBytes2 = 0
 
             For DevCount = 0 To Silence.Length - 1
                 Silence(DevCount) = 128
@@ -140,11 +139,6 @@ Public Class Form1
             waveProvider.BufferLength = 8000 * 20
             waveOut.Init(waveProvider)
 
-            Dim newData(1599) As Byte
-            Dim inCount32 As Int32
-            For inCount32 = 0 To newData.Length - 1
-                newData(inCount32) = 128
-            Next
             ' Three silence blocks give 600 ms of head start before the first received audio.
             waveProvider.AddSamples(Silence, 0, Silence.Length)
             waveProvider.AddSamples(Silence, 0, Silence.Length)
@@ -159,7 +153,6 @@ Public Class Form1
             ' The second provider keeps the default buffer length and overflow behaviour.
             waveProvider2 = New BufferedWaveProvider(New WaveFormat(8000, 8, 1))
             waveOut2.Init(waveProvider2)
-            Dim Dummy(4000) As Byte
             waveProvider2.AddSamples(Silence, 0, Silence.Length)
             waveProvider2.AddSamples(Silence, 0, Silence.Length)
             waveProvider2.AddSamples(Silence, 0, Silence.Length)
@@ -295,11 +288,11 @@ Public Class Form1
                             Data = Data.Substring(WSSMSg.PacketLen)
                             'TC Audio Data
                             Dim decompressed() As Byte = Decompress(WSSMSg.Data)
-                            B1 += decompressed.Length
-                            T1 += WSSMSg.Data.Length
+                            DecompressedBytes1 += decompressed.Length
+                            CompressedBytes1 += WSSMSg.Data.Length
                             ' Compressed bytes as a percentage of decompressed bytes. For example,
                             ' 400 compressed for 1600 decompressed shows "25.000".
-                            Label1.Text = Format(T1 / B1 * 100, "00.000")
+                            Label1.Text = Format(CompressedBytes1 / DecompressedBytes1 * 100, "00.000")
                             If PlayStarted = True Then
                                 ' An empty buffer gets 200 ms of silence first, so playback
                                 ' restarts with a cushion instead of at once.
@@ -397,9 +390,9 @@ Public Class Form1
                             Data = Data.Substring(WSSMSg.PacketLen)
                             'TC Audio Data
                             Dim decompressed() As Byte = Decompress(WSSMSg.Data)
-                            B2 += decompressed.Length
-                            T2 += WSSMSg.Data.Length
-                            Label2.Text = Format(T2 / B2 * 100, "00.000")
+                            DecompressedBytes2 += decompressed.Length
+                            CompressedBytes2 += WSSMSg.Data.Length
+                            Label2.Text = Format(CompressedBytes2 / DecompressedBytes2 * 100, "00.000")
                             If PlayStarted = True Then
                                 If waveProvider2.BufferedBytes = 0 Then waveProvider2.AddSamples(Silence, 0, Silence.Length)
                                 If waveProvider2.BufferedBytes < 4100 Then
@@ -472,10 +465,10 @@ Public Class Form1
     Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles Button5.Click
         ' Resets the ratio counters. The labels keep their last value until the next packet
         ' arrives.
-        B1 = 0
-        T1 = 0
-        B2 = 0
-        T2 = 0
+        DecompressedBytes1 = 0
+        CompressedBytes1 = 0
+        DecompressedBytes2 = 0
+        CompressedBytes2 = 0
     End Sub
 
     Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick

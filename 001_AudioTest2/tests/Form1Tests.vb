@@ -100,9 +100,9 @@ Public Class Form1Tests
     Sub ResetClearsTheFourCounters()
         Dim f As Form1 = OpenWindow("Erstes")
         Ui.Run(Sub()
-                   f.B1 = 10 : f.T1 = 5 : f.B2 = 20 : f.T2 = 7
+                   f.DecompressedBytes1 = 10 : f.CompressedBytes1 = 5 : f.DecompressedBytes2 = 20 : f.CompressedBytes2 = 7
                    f.Button5.PerformClick()
-                   Assert.Equal({0L, 0L, 0L, 0L}, {f.B1, f.T1, f.B2, f.T2})
+                   Assert.Equal({0L, 0L, 0L, 0L}, {f.DecompressedBytes1, f.CompressedBytes1, f.DecompressedBytes2, f.CompressedBytes2})
                    f.Dispose()
                End Sub)
     End Sub
