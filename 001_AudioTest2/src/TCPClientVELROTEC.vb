@@ -52,23 +52,23 @@ Public Class TCPClientVELROTEC
     End Function
 
     Private Sub ConnectCallback(ByVal ar As IAsyncResult)
-        Dim Client As TcpClient = ar.AsyncState
+        Dim localClient As TcpClient = ar.AsyncState
         Try
-            Client.EndConnect(ar)
-            ClientStream = Client.GetStream
+            localClient.EndConnect(ar)
+            ClientStream = localClient.GetStream
             ' The read loop starts before IsConnected is set and Connected is raised, so
             ' ReceivedData can fire first.
             Call ReadClientStream()
             IsConnected = True
-            RaiseEvent Connected(DirectCast(Client.Client.RemoteEndPoint, System.Net.IPEndPoint).Address.ToString, DirectCast(Client.Client.RemoteEndPoint, System.Net.IPEndPoint).Port)
+            RaiseEvent Connected(DirectCast(localClient.Client.RemoteEndPoint, System.Net.IPEndPoint).Address.ToString, DirectCast(localClient.Client.RemoteEndPoint, System.Net.IPEndPoint).Port)
         Catch Ex As Exception
             IsConnected = False
             Try
                 RaiseEvent Disconnected(Ex.Message)
             Catch
             End Try
-            Client.Close()
-            Client = Nothing
+            localClient.Close()
+            localClient = Nothing
         End Try
     End Sub
 

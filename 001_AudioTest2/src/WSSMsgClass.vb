@@ -28,15 +28,15 @@ Public Class WSSMsgClass
         End If
         'OpData.Bin.Type.bit3
         Me.Type = bData(0) And 15
-        Dim LrData As Byte = bData(1)
+        Dim LenByte As Byte = bData(1)
         'OpData.Bin.PayLen.bit1
-        Dim tmpLen As Integer = LrData And 127
+        Dim tmpLen As Integer = LenByte And 127
         'OpData.Bin.Masked.bit7
-        Dim mPos As Boolean = False
+        Dim Mask As Boolean = False
         ' Bit 7 of byte 1 is the mask flag. Its low 7 bits are the length, where 126 and 127
         ' select an extended length field.
-        If (LrData And 128) = 128 Then
-            mPos = True
+        If (LenByte And 128) = 128 Then
+            Mask = True
         End If
         Me.DataLen = tmpLen
         Dim dataPos As Integer = 2
@@ -64,7 +64,7 @@ Public Class WSSMsgClass
         End If
 
         ' A masked frame needs its four key bytes after the length.
-        If mPos And Msg.Length < dataPos + 4 Then
+        If Mask And Msg.Length < dataPos + 4 Then
             Me.Text = ""
             Me.Type = -1
             Exit Sub
@@ -73,7 +73,7 @@ Public Class WSSMsgClass
         Dim maskData As New List(Of Byte)
         'OpData.Bin.Masks.bit4
         For i As Integer = dataPos To dataPos + 3
-            If mPos Then
+            If Mask Then
                 maskData.Add(bData(i))
             Else
                 maskData.Add(0)
@@ -81,7 +81,7 @@ Public Class WSSMsgClass
         Next
 
         Dim maskShift As Integer = dataPos + 4
-        If Not mPos Then
+        If Not Mask Then
             maskShift = dataPos
         End If
 
@@ -129,13 +129,13 @@ Public Class WSSMsgClass
         End If
         'OpData.Bin.Type.bit3
         Me.Type = bData(0) And 15
-        Dim LrData As Byte = bData(1)
+        Dim LenByte As Byte = bData(1)
         'OpData.Bin.PayLen.bit1
-        Dim tmpLen As Integer = LrData And 127
+        Dim tmpLen As Integer = LenByte And 127
         'OpData.Bin.Masked.bit7
-        Dim mPos As Boolean = False
-        If (LrData And 128) = 128 Then
-            mPos = True
+        Dim Mask As Boolean = False
+        If (LenByte And 128) = 128 Then
+            Mask = True
         End If
 
         Me.DataLen = tmpLen
@@ -160,7 +160,7 @@ Public Class WSSMsgClass
             dataPos = 10
         End If
 
-        If mPos And bData.Length < dataPos + 4 Then
+        If Mask And bData.Length < dataPos + 4 Then
             Me.Text = ""
             Me.Type = -1
             Exit Sub
@@ -169,7 +169,7 @@ Public Class WSSMsgClass
         Dim maskData As New List(Of Byte)
         'OpData.Bin.Masks.bit4
         For i As Integer = dataPos To dataPos + 3
-            If mPos Then
+            If Mask Then
                 maskData.Add(bData(i))
             Else
                 maskData.Add(0)
@@ -177,7 +177,7 @@ Public Class WSSMsgClass
         Next
 
         Dim maskShift As Integer = dataPos + 4
-        If Not mPos Then
+        If Not Mask Then
             maskShift = dataPos
         End If
 
