@@ -205,7 +205,7 @@ Public Class TCPClientVELROTEC
     Public Sub SendData(ByVal sData As String)
         Try
             ' Uses the same system ANSI code page that DataReceived decodes with.
-            Dim databuff() As Byte = System.Text.ASCIIEncoding.Default.GetBytes(sData.ToCharArray)
+            Dim databuff() As Byte = System.Text.Encoding.Default.GetBytes(sData.ToCharArray)
             If ClientStream IsNot Nothing And databuff.Length <> 0 Then
                 Try
                     ClientStream.BeginWrite(databuff, 0, databuff.Length, AddressOf SendData_WriteCallBack, ClientStream)

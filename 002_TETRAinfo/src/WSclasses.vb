@@ -17,7 +17,7 @@ Public Class WSSMsgClass
         End If
         ' Characters go back to bytes via the ANSI code page. The caller must build Msg with the
         ' same encoding, or bytes above 127 do not survive.
-        Dim Message() As Byte = System.Text.ASCIIEncoding.Default.GetBytes(Msg.ToCharArray)
+        Dim Message() As Byte = System.Text.Encoding.Default.GetBytes(Msg.ToCharArray)
         If Message.Length < 2 Then
             Type = -1
             Exit Sub
@@ -91,7 +91,7 @@ Public Class WSSMsgClass
         Next
 
         ' The payload is decoded as UTF-8 whatever the opcode, so a binary frame also yields Text.
-        Text = System.Text.ASCIIEncoding.UTF8.GetString(TextMsg)
+        Text = System.Text.Encoding.UTF8.GetString(TextMsg)
     End Sub
 End Class
 

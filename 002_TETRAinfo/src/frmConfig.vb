@@ -98,7 +98,7 @@ Public Class frmConfig
     ''' The colour and opacity are applied to frmBack at once as a preview. Only Save = True copies
     ''' them into the frmMiniT cfg values, which Load and Cancel read back.
     ''' </summary>
-    Public Sub SetBackColor(Optional ByVal Save As [Boolean] = False)
+    Public Sub SetBackColor(Optional ByVal Save As Boolean = False)
         Dim lngRed As Integer = trkRed.Value
         Dim lngGreen As Integer = trkGreen.Value
         Dim lngBlue As Integer = trkBlue.Value

@@ -341,7 +341,7 @@ Public Class frmMiniT
     ''' The order matters here. Settings are loaded first, then an optional .cfg file overrides
     ''' them, and only after that are the UDP ports opened, so the file's ports are the ones used.
     ''' </summary>
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmMiniT_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
 
         'Array füllen
@@ -421,7 +421,7 @@ Public Class frmMiniT
 
     End Sub
 
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmMiniT_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
             SettingsSave()
             My.Application.DoEvents()
@@ -607,11 +607,7 @@ Public Class frmMiniT
             ' come from three separate lines. Without a name or with a size of 1 or less, the
             ' current font stays.
             If cfgForeFontName <> "" AndAlso cfgForeFontSize > 1 Then
-                Dim fs As FontStyle
-                fs = CType(cfgForeFontStyle, FontStyle)
-                Dim f As System.Drawing.Font
-                f = New System.Drawing.Font(cfgForeFontName, cfgForeFontSize, fs)
-                cfgForeFont = f
+                cfgForeFont = New System.Drawing.Font(cfgForeFontName, cfgForeFontSize, CType(cfgForeFontStyle, FontStyle))
                 lbl1.ForeColor = cfgForeColor
                 lbl1.Font = cfgForeFont
             End If
