@@ -68,7 +68,6 @@ Public Class TCPClientVELROTEC
             Catch
             End Try
             localClient.Close()
-            localClient = Nothing
         End Try
     End Sub
 

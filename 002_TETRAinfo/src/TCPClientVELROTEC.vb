@@ -61,7 +61,6 @@ Public Class TCPClientVELROTEC
             ' Client still refers to this closed TcpClient, so Connect must be called again to
             ' retry.
             localClient.Close()
-            localClient = Nothing
         End Try
     End Sub
 
